@@ -1,0 +1,66 @@
+Imports System.Threading
+
+Partial Public Class fmMarigold
+    Inherits System.Windows.Forms.Form
+
+    Private Sub bnHide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnHide.Click
+
+        Try
+
+            'STEP 1: Show the notify icon
+            'STEP 2: Create a context menu with the options to exit and restore
+            '          the app (the actual menu options created in the main form, not the 
+            '          design surface).
+
+                'STEP 3: Create the in-form menu items
+                ' menuItem1 (exit the app) and menuItem2 (restore the app)
+
+                'STEP 3.1: Add 2 menu items to the context menu
+                icoMarigold.Visible = True
+                mnu = New ContextMenu()
+                ' Assigning new items to the WithEvents fields moves the Handles wiring onto them,
+                ' so the click handlers below follow each rebuilt menu.
+                menuItem1 = New MenuItem()
+                menuItem2 = New MenuItem()
+                mnu.MenuItems.AddRange(New MenuItem() {menuItem1})
+                mnu.MenuItems.AddRange(New MenuItem() {menuItem2})
+    
+                ' STEP 3.2: Set the text of the menu items and the index
+                menuItem1.Index = 0
+                menuItem1.Text = "Exit"
+
+                ' Setting Index reorders the item within the menu; Restore is placed at 0 last, so
+                ' it sits above Exit.
+                menuItem2.Index = 0
+                menuItem2.Text = "Restore"
+
+                'STEP 3.3: Set the context menu for this icon
+                icoMarigold.ContextMenu = mnu
+
+
+                Me.WindowState = FormWindowState.Minimized
+                Thread.Sleep(200)
+                Me.ShowInTaskbar = False ' The minimized form does not appear in the taskbar 
+                Me.Visible = False 'The form no longer appears in the screen nor taskbar
+
+
+        Catch ex As Exception
+        End Try
+        
+    End Sub
+
+    Private Sub menuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem1.Click
+        ' End stops the process without further cleanup, so the icon is disposed first to take it
+        ' out of the tray at once.
+        icoMarigold.Dispose()
+        End
+    End Sub
+
+    Private Sub menuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem2.Click
+        Me.Visible = True
+        Me.WindowState = FormWindowState.Normal
+        ' The tray icon shows only while the window is hidden.
+        icoMarigold.Visible = False
+    End Sub
+
+End Class
