@@ -70,7 +70,7 @@ Partial Public Class fmMarigold
 #Region "Auto Scan"
 
     ' Each tries the ports in COMList with its device's probe, as the matching Verify does, and
-    ' leaves PortName on the port that answered.
+    ' leaves PortName on the port that answered, the device ready.
     Private Function PRTFound() As Boolean
         For Each strPort As String In COMList
             Try
@@ -80,7 +80,10 @@ Partial Public Class fmMarigold
                 spPRT.WriteLine(Chr(27) & "@" & Chr(29) & "IB")
                 Thread.Sleep(300)
                 spPRT.Close()
-                If blnPRTFound Then Return True
+                If blnPRTFound Then
+                    PRTReady = True
+                    Return True
+                End If
             Catch ex As Exception
             End Try
         Next
@@ -100,7 +103,10 @@ Partial Public Class fmMarigold
                 spBP.WriteLine(Chr(2) & "CPC04:")
                 Thread.Sleep(300)
                 spBP.Close()
-                If blnBPFound Then Return True
+                If blnBPFound Then
+                    BPReady = True
+                    Return True
+                End If
             Catch ex As Exception
             End Try
         Next
@@ -116,7 +122,10 @@ Partial Public Class fmMarigold
                 spBMI.WriteLine("")
                 Thread.Sleep(300)
                 spBMI.Close()
-                If blnBMIFound Then Return True
+                If blnBMIFound Then
+                    BMIReady = True
+                    Return True
+                End If
             Catch ex As Exception
             End Try
         Next
