@@ -107,7 +107,7 @@ Partial Public Class fmMarigold
             ReDim tblPersonal(iRecords - 1)
 
             'See how many records need to be processed
-            iTotPersonalList = iRecords - 2
+            iTotPersonalList = iRecords - 1
             pbReport.Minimum = 0
             pbReport.Maximum = iTotPersonalList
             For iRowCount = 0 To iTotPersonalList
@@ -136,11 +136,11 @@ Partial Public Class fmMarigold
             ' The first occurrence of an ID in sheet order is written as the latest measurement,
             ' and the last occurrence as the oldest. This relies on the "All" sheet listing newer
             ' rows above older ones.
-            For iRowCount = 1 To iTotUserRecords
+            For iRowCount = 0 To iTotUserRecords
                 pbReport.Value = iRowCount
                 bMatchFound = False
                 'Find out if this is a 2nd occurance of a data record on the report
-                For iDatabaseRowCount = 1 To iRowCount - 1
+                For iDatabaseRowCount = 0 To iRowCount - 1
                     'If this is not a unique ID number then skip it
                     If tblDatabase(iDatabaseRowCount).IDNum = tblDatabase(iRowCount).IDNum Then
                         bMatchFound = True
@@ -175,8 +175,8 @@ Partial Public Class fmMarigold
                     objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 4).Value = tblDatabase(iRowCount).UserWt
                     objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 5).Value = tblDatabase(iRowCount).UserBMI
                     'Find the oldest measurement on the current database
-                    For iPreviousRecord = 0 To iTotUserRecords - 1
-                        ' This scans from the last index back to 1, for example 9, 8, ... 1 when
+                    For iPreviousRecord = 0 To iTotUserRecords
+                        ' This scans from the last index back to 0, for example 9, 8, ... 0 when
                         ' iTotUserRecords is 9. The first hit is the bottom-most row for the ID.
                         ' With a single record, that is the same row as the latest one.
                         If tblDatabase(iTotUserRecords - iPreviousRecord).IDNum = tblDatabase(iRowCount).IDNum Then
