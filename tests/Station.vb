@@ -103,11 +103,12 @@ Public Module Station
     Private Class DialogAnswerer
         Public lstMessages As New List(Of String)
         Public blnDone As Boolean = False
-        Private frmMain As Form
+        Private lstBefore As New List(Of Form)       ' forms already open: not dialogs of this action
         Private strInput As String
 
         Public Sub New(ByVal frm As Form, ByVal strAnswer As String)
-            frmMain = frm
+            lstBefore.Add(frm)
+            lstBefore.AddRange(Application.OpenForms.Cast(Of Form))
             strInput = strAnswer
         End Sub
 
@@ -115,7 +116,7 @@ Public Module Station
             Do Until blnDone
                 Try
                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        If frm IsNot frmMain AndAlso frm.Visible AndAlso frm.IsHandleCreated Then frm.Invoke(New Action(Of Form)(AddressOf Answer), frm)
+                        If Not lstBefore.Contains(frm) AndAlso frm.Visible AndAlso frm.IsHandleCreated Then frm.Invoke(New Action(Of Form)(AddressOf Answer), frm)
                     Next
                 Catch ex As Exception
                 End Try
