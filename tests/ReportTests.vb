@@ -55,10 +55,16 @@ Public Class ReportTests
         data = reportData
     End Sub
 
+    ' Runs a report button and checks that its only message names strFile beside the program.
+    Private Sub StoredAs(ByVal strFile As String, ByVal strHandler As String, Optional ByVal strInput As String = "")
+        Dim lstMessages As List(Of String) = Answering(frm, strHandler, strInput)
+        Assert.Equal({"Report stored as " & Path.Combine(data.strDir, strFile)}, lstMessages.Select(Function(s) s.Replace("\", "/")).ToArray())
+    End Sub
+
     <Fact()> _
     Public Sub IndividualReportHoldsThePersonsFigures()
         Dim strFile As String = "S1 Report " & DateString & ".xls"
-        Assert.Equal({"Report stored as " & Path.Combine(data.strDir, strFile)}, Answering(frm, "bnIndividual_Click", "s1").Select(Function(s) s.Replace("\", "/")).ToArray())
+        StoredAs(strFile, "bnIndividual_Click", "s1")
         Dim cell As Func(Of Integer, Integer, String) = data.Cells(strFile, "Report")
         Assert.Equal({"Alice Tan", "ENG", "S1", CStr(Now.Year - 1990)}, {cell(1, 2), cell(2, 2), cell(3, 2), cell(4, 2)})
         Assert.Equal({"1.60m", "1.60m", "60.0kg", "58.0kg", "23.40", "22.70"}, {cell(6, 2), cell(6, 4), cell(7, 2), cell(7, 4), cell(8, 2), cell(8, 4)})
@@ -73,7 +79,7 @@ Public Class ReportTests
     <Fact()> _
     Public Sub FullReportHoldsEveryPersonAndTheTotals()
         Dim strFile As String = "Report " & DateString & ".xls"
-        Assert.Equal({"Report stored as " & Path.Combine(data.strDir, strFile)}, Answering(frm, "bnFull_Click").Select(Function(s) s.Replace("\", "/")).ToArray())
+        StoredAs(strFile, "bnFull_Click")
         Dim cell As Func(Of Integer, Integer, String) = data.Cells(strFile, "Full Records")
         Assert.Equal({"Alice Tan", "Bob Lim", "Carol Ng", "Dan Koh", Nothing}, {cell(2, 1), cell(3, 1), cell(4, 1), cell(5, 1), cell(6, 1)})
         Assert.Equal({CStr(#1/10/2026#), "60", CStr(#6/10/2026#), "58", "Low Risk", Nothing, "-2.0"}, {cell(2, 2), cell(2, 4), cell(2, 6), cell(2, 8), cell(2, 10), cell(2, 12), cell(2, 13)})
@@ -87,7 +93,7 @@ Public Class ReportTests
     <Fact()> _
     Public Sub DepartmentReportHoldsItsPeopleOnly()
         Dim strFile As String = "ENG Report " & DateString & ".xls"
-        Assert.Equal({"Report stored as " & Path.Combine(data.strDir, strFile)}, Answering(frm, "bnDept_Click", "eng").Select(Function(s) s.Replace("\", "/")).ToArray())
+        StoredAs(strFile, "bnDept_Click", "eng")
         Dim cell As Func(Of Integer, Integer, String) = data.Cells(strFile, "Full Records")
         Assert.Equal({"Alice Tan", "Bob Lim", Nothing}, {cell(2, 1), cell(3, 1), cell(4, 1)})
         Assert.Equal({"60", "58", "-2.0", "90", "85", "-10.5", "-5.0"}, {cell(2, 4), cell(2, 8), cell(2, 13), cell(3, 4), cell(3, 8), cell(3, 12), cell(3, 13)})
