@@ -17,4 +17,18 @@ Public Class StartTests
         frm.Close()
     End Sub
 
+    ' Hide puts the window in the tray; the tray menu's Restore brings it back.
+    <Fact()> _
+    Public Sub HideThenRestoreFromTheTrayMenu()
+        Global.Marigold.My.MySettings.Default.PRT = 0      ' an unset port: the load checks no device
+        Dim frm As New fmMarigold()
+        frm.Show()
+        Dim ico As NotifyIcon = GetMember(frm, "icoMarigold")
+        CallMember(frm, "bnHide_Click", frm, EventArgs.Empty)
+        Assert.Equal({False, True}, {frm.Visible, ico.Visible})
+        CType(GetMember(frm, "menuItem2"), MenuItem).PerformClick()
+        Assert.Equal({True, False}, {frm.Visible, ico.Visible})
+        frm.Close()
+    End Sub
+
 End Class

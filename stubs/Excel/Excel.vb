@@ -160,7 +160,8 @@ Public Class Range
         End Get
     End Property
 
-    ' Numbers come back as Double, text as String, dates as Date, an empty cell as Nothing.
+    ' Numbers come back as Double, text as String, dates as Date (Excel's day 0 is 1899-12-30),
+    ' an empty cell as Nothing.
     Public Property Value() As Object
         Get
             Dim r As IRow = sheet.GetRow(intRow - 1)
@@ -171,7 +172,7 @@ Public Class Range
             If t = CellType.Formula Then t = c.CachedFormulaResultType
             Select Case t
                 Case CellType.Numeric
-                    If DateUtil.IsCellDateFormatted(c) Then Return c.DateCellValue
+                    If DateUtil.IsCellDateFormatted(c) Then Return Date.FromOADate(c.NumericCellValue)
                     Return c.NumericCellValue
                 Case CellType.String
                     Return c.StringCellValue
@@ -198,10 +199,10 @@ Public Class Range
         ElseIf TypeOf value Is Boolean Then
             c.SetCellValue(CBool(value))
         ElseIf TypeOf value Is Date Then
-            ' Excel keeps a date as days since 1899-12-30; a time of day alone is a fraction.
+            ' Excel keeps a date as days since 1899-12-30; a time of day alone is a fraction below 1.
             Dim dt As Date = value
             Dim wb As IWorkbook = sheet.Workbook
-            Dim intFormat As Short = wb.CreateDataFormat().GetFormat(If(dt.Date = Date.MinValue, "h:mm:ss", "dd/mm/yyyy"))
+            Dim intFormat As Short = wb.CreateDataFormat().GetFormat(If(dt.ToOADate() < 1, "h:mm:ss", "dd/mm/yyyy"))
             Dim style As ICellStyle = Nothing
             For i As Integer = 0 To wb.NumCellStyles - 1
                 If wb.GetCellStyleAt(i).DataFormat = intFormat Then style = wb.GetCellStyleAt(i)
