@@ -46,6 +46,7 @@ Partial Public Class fmMarigold
             End If
             objXls = CreateObject("Excel.Application")
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Marigold")
         End Try
 
     End Sub
@@ -100,6 +101,7 @@ Partial Public Class fmMarigold
 #Region "Device Initialization"
 
     Private Sub VerifyBMI(ByRef PortNum As Integer)
+        blnBMIFound = False
         If spBMI.IsOpen Then
             spBMI.Close()
         End If
@@ -125,6 +127,7 @@ Partial Public Class fmMarigold
     End Sub
 
     Private Sub VerifyBP(ByRef PortNum As Integer)
+        blnBPFound = False
         If spBP.IsOpen Then
             spBP.Close()
         End If
@@ -189,6 +192,11 @@ Partial Public Class fmMarigold
 
         Dim strMsg As String
 
+        ' A reading updates the labels, so it is handled on the form's thread.
+        If BPReady And Me.InvokeRequired Then
+            Me.Invoke(New SerialDataReceivedEventHandler(AddressOf spBP_DataReceived), sender, e)
+            Return
+        End If
         strMsg = spBP.ReadExisting()
         If Not BPReady Then
             strBP &= strMsg
@@ -241,6 +249,11 @@ Partial Public Class fmMarigold
         Dim strID, strCurrStat, strcRNGE As String
         Dim sngHt, sngWt, sngBMI, sngHWt, sngLWt, sngTarget As Single
 
+        ' A reading updates the labels, so it is handled on the form's thread.
+        If BMIReady And Me.InvokeRequired Then
+            Me.Invoke(New SerialDataReceivedEventHandler(AddressOf spBMI_DataReceived), sender, e)
+            Return
+        End If
         Try
             If (Not BMIReady) Then
                 blnBMIFound = False
@@ -280,6 +293,7 @@ Partial Public Class fmMarigold
                 End If
             End If
         Catch ex As Exception
+            strRecord = String.Empty
             MsgBox(ex.ToString())
         End Try
 
@@ -323,6 +337,7 @@ Partial Public Class fmMarigold
             End Select
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -351,12 +366,12 @@ Partial Public Class fmMarigold
         BMIReady = False
         BPReady = False
         PRTReady = False
-        Call Me.VerifyBMI(Int32.Parse(tbBMIPort.Text))
-        Call Me.VerifyBP(Int32.Parse(tbBPPort.Text))
-        Call Me.VerifyPRT(Int32.Parse(tbPRTPort.Text))
+        Call Me.VerifyBMI(Val(tbBMIPort.Text))
+        Call Me.VerifyBP(Val(tbBPPort.Text))
+        Call Me.VerifyPRT(Val(tbPRTPort.Text))
 
         If BMIReady Then
-            My.Settings.BMI = Int32.Parse(tbBMIPort.Text)
+            My.Settings.BMI = Val(tbBMIPort.Text)
             tabCtrl.SelectTab(0)
             spBMI.Open()
             pbBMIDisconnect.Visible = False
@@ -372,9 +387,9 @@ Partial Public Class fmMarigold
             pbPRTDisconnect.Visible = False
         End If
 
-        My.Settings.BMI = Int32.Parse(tbBMIPort.Text)
-        My.Settings.BP = Int32.Parse(tbBPPort.Text)
-        My.Settings.PRT = Int32.Parse(tbPRTPort.Text)
+        My.Settings.BMI = Val(tbBMIPort.Text)
+        My.Settings.BP = Val(tbBPPort.Text)
+        My.Settings.PRT = Val(tbPRTPort.Text)
         My.Settings.Save()
 
     End Sub
@@ -387,6 +402,7 @@ Partial Public Class fmMarigold
 
     Private Sub bnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnQuit.Click
 
+        If objXls IsNot Nothing Then objXls.Quit()
         End
 
     End Sub
@@ -426,7 +442,8 @@ Partial Public Class fmMarigold
             Next
             CType(objXls, Object).Workbooks.Close()
         Catch ex As Exception
-
+            MsgBox("Measurement not saved to Full.xls: " & ex.Message, MsgBoxStyle.Critical, "Full.xls")
+            If objXls IsNot Nothing Then objXls.Workbooks.Close()
         End Try
 
     End Sub

@@ -59,6 +59,7 @@ Partial Public Class fmMarigold
     Private Sub menuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem2.Click
         Me.Visible = True
         Me.WindowState = FormWindowState.Normal
+        Me.ShowInTaskbar = True
         ' The tray icon shows only while the window is hidden.
         icoMarigold.Visible = False
     End Sub

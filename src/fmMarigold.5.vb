@@ -88,8 +88,9 @@ Partial Public Class fmMarigold
 
                         fTemplate.Worksheets("Report").Cells(3, 2) = sAns
 
-                        'Age
-                        fTemplate.Worksheets("Report").Cells(4, 2) = Now.Year - Year(CDate(fIndividual.Worksheets("Personal Particulars").Cells(lRow, 4).value))
+                        'Age, one less until this year's birthday
+                        Dim dtBirth As Date = CDate(fIndividual.Worksheets("Personal Particulars").Cells(lRow, 4).value)
+                        fTemplate.Worksheets("Report").Cells(4, 2) = Now.Year - dtBirth.Year - IIf(dtBirth.AddYears(Now.Year - dtBirth.Year) > Today, 1, 0)
 
                         ' The same details are repeated at rows 60 to 63 for the second part of
                         ' the report.
@@ -100,7 +101,7 @@ Partial Public Class fmMarigold
                         fTemplate.Worksheets("Report").Cells(62, 2) = sAns
 
                         'Age
-                        fTemplate.Worksheets("Report").Cells(63, 2) = Now.Year - Year(CDate(fIndividual.Worksheets("Personal Particulars").Cells(lRow, 4).value))
+                        fTemplate.Worksheets("Report").Cells(63, 2) = Now.Year - dtBirth.Year - IIf(dtBirth.AddYears(Now.Year - dtBirth.Year) > Today, 1, 0)
 
                         Exit For
                     End If
@@ -135,7 +136,7 @@ Partial Public Class fmMarigold
 
                 ' The latest figures come from the last copied row, which is the last match in
                 ' master row order. With no matching rows this reads row 1 of Data; a value there
-                ' that is not a number throws, and the Catch ends the run with no message.
+                ' that is not a number throws, and the Catch ends the run with its message.
                 Dim w As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 2).value)
                 Dim h As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 3).value)
                 Dim bmi As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 4).value)
@@ -227,7 +228,7 @@ Partial Public Class fmMarigold
                 MsgBox("Report stored as " & sOutput, MsgBoxStyle.Information, "Report Generated")
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Report Generation")
         End Try
 
     End Sub

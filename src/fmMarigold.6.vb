@@ -124,6 +124,7 @@ Partial Public Class fmMarigold
             'Close the database 
             objExcel.Workbooks(1).Close()
             objExcel.Quit()                                             'Quit Excel
+            objExcel = CreateObject("Excel.Application")
             objExcel.Workbooks.Open(sFile)          'Open the Processing Excel spreadsheet
             objExcel.Worksheets("Report").Cells(1, 2).Value = My.Settings.OrgName
             objExcel.Worksheets("Report").Cells(2, 2).Value = Now.Date
@@ -273,7 +274,8 @@ Partial Public Class fmMarigold
             Me.Cursor = Cursors.Arrow
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Report Generation")
+            Me.Cursor = Cursors.Arrow
         End Try
 
     End Sub

@@ -58,7 +58,7 @@ Partial Public Class fmMarigold
             Dim Personal() As Personal
             Dim iSize As Integer
 
-            Dim Measurement() As Measurement
+            Dim Measurement() As Measurement = {}
             Dim iMSize As Integer
 
             Dim mea As Measurement
@@ -110,7 +110,7 @@ Partial Public Class fmMarigold
                 per.IDNum = objEx.Worksheets("Personal Particulars").Cells(iPerson + 1, 2).value
                 per.PersonalName = objEx.Worksheets("Personal Particulars").Cells(iPerson + 1, 3).value
 
-                If per.DeptName.ToUpper = sDept Then
+                If UCase(per.DeptName) = sDept Then
                     ' iMatch is both the next free index and the number of matches so far.
                     ReDim Preserve Personal(iMatch)
 
@@ -160,6 +160,7 @@ Partial Public Class fmMarigold
 
             objEx.Workbooks(1).Close()
             objEx.Quit()
+            objEx = CreateObject("Excel.Application")
 
             objEx.Workbooks.Open(sReportName)
 

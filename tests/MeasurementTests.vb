@@ -5,6 +5,7 @@ Imports Marigold
 Public Class StationForm
     Public frm As fmMarigold
     Public lstAtStart As New List(Of Boolean)      ' ready, port open, icon shown: PRT, BP, BMI
+    Public lstOffThread As New List(Of String)     ' labels set from a thread other than the form's
 
     Public Sub New()
         StartStation()
@@ -17,6 +18,10 @@ Public Class StationForm
             lstAtStart.Add(GetMember(frm, strDevice & "Ready"))
             lstAtStart.Add(CType(GetMember(frm, "sp" & strDevice), IO.Ports.SerialPort).IsOpen)
             lstAtStart.Add(CType(GetMember(frm, "pb" & strDevice & "Disconnect"), PictureBox).Visible)
+        Next
+        For Each strLabel As String In New String() {"lbBP", "lbID"}
+            Dim strName As String = strLabel
+            AddHandler CType(GetMember(frm, strName), Label).TextChanged, Sub() If frm.InvokeRequired Then lstOffThread.Add(strName)
         Next
     End Sub
 End Class
@@ -49,12 +54,16 @@ Public Class MeasurementTests
         Assert.Equal("68", Text("lbPulse"))
         Assert.Equal("Stage 1 Hypertension", Text("lbCat"))
         Assert.Equal("", Text("lbWt"))
+        Assert.Empty(station.lstOffThread)
     End Sub
 
     ' The BMI reading is shown, printed on a label and appended to Full.xls; 3 s later the
     ' display is empty again.
     <Fact()> _
     Public Sub BMIReadingIsShownPrintedAndRecorded()
+        SyncLock DeviceOutput
+            DeviceOutput.Clear()
+        End SyncLock
         Device("bp 125 82 71")
         WaitUntil(Function() Text("lbBP") = "125/82 mmHg")
         Device("bmi S7654321B 72.5 1.75")
@@ -81,6 +90,24 @@ Public Class MeasurementTests
 
         WaitUntil(Function() Text("lbID") = "")
         Assert.Equal("", Text("lbBMI"))
+        Assert.Empty(station.lstOffThread)
+    End Sub
+
+    ' A reading that Full.xls can't take is still shown and printed, and the user is told.
+    <Fact()> _
+    Public Sub BMIReadingNotRecordedSaysSo()
+        Dim strFull As String = Path.Combine(Global.Marigold.My.MyProject.Application.Info.DirectoryPath, "Full.xls")
+        File.Move(strFull, strFull & ".away")
+        Try
+            Dim lstMessages As List(Of String) = Answering(frm, Sub()
+                                                                    Device("bmi S0000009C 60 1.6")
+                                                                    WaitUntil(Function() Text("lbID") = "S0000009C")
+                                                                End Sub)
+            Assert.Single(lstMessages)
+            Assert.StartsWith("Measurement not saved to Full.xls", lstMessages(0))
+        Finally
+            File.Move(strFull & ".away", strFull)
+        End Try
     End Sub
 
     ' Auto Scan tries the machine's serial ports, where the three cables are linked as ttyUSB3-5.
@@ -120,13 +147,20 @@ Public Class DeviceCheckTests
         Assert.Contains("BP not found at COM8", lstMessages)
         Assert.Contains("B1000-M not found at COM9", lstMessages)
         Assert.False(GetMember(frm, "PRTReady"))
+        ' An empty box is port 0, which is not there either.
+        CType(GetMember(frm, "tbBMIPort"), TextBox).Text = ""
+        Assert.Contains("B1000-M not found at COM0", Answering(frm, "bnSave_Click"))
     End Sub
 
-    ' A port that opens but where nothing answers leaves the device not ready.
+    ' A port that opens but where nothing answers leaves the device not ready, even after a
+    ' device was found before.
     <Fact()> _
     Public Sub VerifyWithNoAnswerLeavesTheDeviceNotReady()
         Cable(6)
         Dim frm As New fmMarigold()
+        For Each strDevice As String In New String() {"BMI", "BP", "PRT"}
+            SetMember(frm, "bln" & strDevice & "Found", True)
+        Next
         CallMember(frm, "VerifyBP", 6)
         CallMember(frm, "VerifyPRT", 6)
         CallMember(frm, "VerifyBMI", 6)
@@ -164,6 +198,14 @@ Public Class DeviceCheckTests
         Assert.Equal(strStatus, args(7))
         Assert.Equal("74.0 kg - 92.0 kg", args(8))
         Assert.Equal(sngTarget, CSng(args(9)), 1)
+    End Sub
+
+    ' A record whose numbers can't be read is an error, not a reading of zeros.
+    <Fact()> _
+    Public Sub GetInfoRejectsARecordItCannotRead()
+        Dim frm As New fmMarigold()
+        Dim args() As Object = {Chr(2) & "B1008X1" & vbTab & "1" & vbTab & "?" & vbTab & "1.75" & vbTab & "23.7" & Chr(3), "", 0.0F, 0.0F, 0.0F, 0.0F, 0.0F, "", "", 0.0F}
+        Assert.Throws(Of Reflection.TargetInvocationException)(Function() CallMember(frm, "GetInfo", args))
     End Sub
 
 End Class

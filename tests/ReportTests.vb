@@ -1,7 +1,8 @@
 Imports System.IO
 Imports Marigold
 
-' Full.xls with four people in two departments, two measurements each, the newer below.
+' Full.xls with four people in two departments, two measurements each, the newer below, and a
+' fifth person with no department and no measurement. Alice's birthday is tomorrow.
 Public Class ReportData
     Public strDir As String = Global.Marigold.My.MyProject.Application.Info.DirectoryPath
 
@@ -11,8 +12,8 @@ Public Class ReportData
         Dim xl As New Excel.Application
         xl.Workbooks.Open(Path.Combine(strDir, "Full.xls"))
         Dim arrPeople(,) As Object = { _
-            {"ENG", "S1", "Alice Tan", #5/1/1990#}, {"ENG", "S2", "Bob Lim", #3/2/1980#}, _
-            {"HR", "S3", "Carol Ng", #7/3/1995#}, {"HR", "S4", "Dan Koh", #1/4/1970#}}
+            {"ENG", "S1", "Alice Tan", Today.AddDays(1).AddYears(-36)}, {"ENG", "S2", "Bob Lim", #3/2/1980#}, _
+            {"HR", "S3", "Carol Ng", #7/3/1995#}, {"HR", "S4", "Dan Koh", #1/4/1970#}, {Nothing, "S5", "Eve Ong", #2/5/1985#}}
         Dim arrRows(,) As Object = { _
             {"S1", 1.6, 60.0, 23.4, "Moderate Risk", "47.4 - 58.9", -1.1, 120, 80, 70, "Pre-Hypertension", #1/10/2026#}, _
             {"S2", 1.8, 90.0, 27.8, "High Risk", "59.9 - 74.5", -15.5, 150, 95, 80, "Stage 1 Hypertension", #1/11/2026#}, _
@@ -22,7 +23,7 @@ Public Class ReportData
             {"S2", 1.8, 85.0, 26.2, "Moderate Risk", "59.9 - 74.5", -10.5, 145, 92, 78, "Stage 1 Hypertension", #6/11/2026#}, _
             {"S3", 1.55, 45.0, 18.7, "Low Risk", "44.4 - 55.3", Nothing, 112, 72, 66, "Normal", #6/12/2026#}, _
             {"S4", 1.7, 70.0, 24.2, "Moderate Risk", "53.5 - 66.5", -3.5, 128, 84, 74, "Pre-Hypertension", #6/13/2026#}}
-        For intRow As Integer = 0 To 3
+        For intRow As Integer = 0 To 4
             For intCol As Integer = 0 To 3
                 xl.Worksheets("Personal Particulars").Cells(intRow + 2, intCol + 1) = arrPeople(intRow, intCol)
             Next
@@ -66,7 +67,7 @@ Public Class ReportTests
         Dim strFile As String = "S1 Report " & DateString & ".xls"
         StoredAs(strFile, "bnIndividual_Click", "s1")
         Dim cell As Func(Of Integer, Integer, String) = data.Cells(strFile, "Report")
-        Assert.Equal({"Alice Tan", "ENG", "S1", CStr(Now.Year - 1990)}, {cell(1, 2), cell(2, 2), cell(3, 2), cell(4, 2)})
+        Assert.Equal({"Alice Tan", "ENG", "S1", "35", "35"}, {cell(1, 2), cell(2, 2), cell(3, 2), cell(4, 2), cell(63, 2)})
         Assert.Equal({"1.60m", "1.60m", "60.0kg", "58.0kg", "23.40", "22.70"}, {cell(6, 2), cell(6, 4), cell(7, 2), cell(7, 4), cell(8, 2), cell(8, 4)})
         Assert.Equal({"1.60m", "58.0kg", "22.70", "1.60m", "60.0kg", "23.40"}, {cell(10, 2), cell(11, 2), cell(12, 2), cell(10, 4), cell(11, 4), cell(12, 4)})
         Assert.Equal({"Low Risk", "47.4kg - 58.9kg", Nothing, "-2.0kg"}, {cell(14, 2), cell(15, 2), cell(16, 2), cell(17, 2)})
@@ -100,6 +101,24 @@ Public Class ReportTests
         cell = data.Cells(strFile, "Report")
         Assert.Equal({"Acme Health", "ENG", "1.80m", "1.60m", "1.70m", "85.0kg", "58.0kg", "71.5kg", "0.0kg", "-5.0kg"}, _
             {cell(1, 2), cell(1, 5), cell(6, 2), cell(6, 4), cell(6, 6), cell(7, 2), cell(7, 4), cell(7, 6), cell(10, 2), cell(11, 2)})
+        ' A department with no measurements (a mistyped name) gives a report with no rows.
+        StoredAs("NOBODY Report " & DateString & ".xls", "bnDept_Click", "nobody")
+    End Sub
+
+    ' A report that fails, here for want of its template, says why.
+    <Fact()> _
+    Public Sub FailedReportSaysWhy()
+        For Each strTemplate As String In New String() {"Report.xls", "Full Report S.xls"}
+            Dim strPath As String = Path.Combine(data.strDir, "Templates", strTemplate)
+            File.Move(strPath, strPath & ".away")
+            Try
+                Dim lstMessages As List(Of String) = Answering(frm, If(strTemplate = "Report.xls", "bnIndividual_Click", "bnFull_Click"), "s1")
+                Assert.Single(lstMessages)
+                Assert.Contains(strTemplate, lstMessages(0))
+            Finally
+                File.Move(strPath & ".away", strPath)
+            End Try
+        Next
     End Sub
 
     ' An empty (or cancelled) ID or department writes no report.

@@ -27,7 +27,7 @@ Public Class StartTests
         CallMember(frm, "bnHide_Click", frm, EventArgs.Empty)
         Assert.Equal({False, True}, {frm.Visible, ico.Visible})
         CType(GetMember(frm, "menuItem2"), MenuItem).PerformClick()
-        Assert.Equal({True, False}, {frm.Visible, ico.Visible})
+        Assert.Equal({True, False, True}, {frm.Visible, ico.Visible, frm.ShowInTaskbar})
         frm.Close()
     End Sub
 

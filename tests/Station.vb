@@ -17,6 +17,10 @@ Public Module Station
         Return obj.GetType().GetProperty(strName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(obj, Nothing)
     End Function
 
+    Public Sub SetMember(ByVal obj As Object, ByVal strName As String, ByVal objValue As Object)
+        obj.GetType().GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(obj, objValue)
+    End Sub
+
     Public Function CallMember(ByVal obj As Object, ByVal strName As String, ByVal ParamArray args() As Object) As Object
         Dim mi As MethodInfo = obj.GetType().GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic)
         Dim objResult As Object = mi.Invoke(obj, args)
@@ -69,12 +73,14 @@ Public Module Station
         prcDevices.StandardInput.WriteLine(strCommand)
     End Sub
 
-    ' Waits up to 10 s for a line that starts with strStart.
+    ' Waits up to 10 s for a line that starts with strStart. Waiting, the test's thread runs the
+    ' form's messages, as the program's message loop does.
     Public Sub WaitFor(ByVal lstLines As List(Of String), ByVal strStart As String)
         For intTry As Integer = 1 To 200
             SyncLock lstLines
                 If lstLines.Any(Function(s) s.StartsWith(strStart)) Then Return
             End SyncLock
+            Application.DoEvents()
             Thread.Sleep(50)
         Next
         Throw New TimeoutException(strStart)
@@ -83,6 +89,7 @@ Public Module Station
     Public Sub WaitUntil(ByVal fnCheck As Func(Of Boolean))
         For intTry As Integer = 1 To 200
             If fnCheck() Then Return
+            Application.DoEvents()
             Thread.Sleep(50)
         Next
     End Sub
@@ -90,11 +97,16 @@ Public Module Station
     ' Runs a click handler of the form as a user would meet it: each InputBox gets strInput and
     ' OK, each message box is read and closed. Gives the texts of the message boxes.
     Public Function Answering(ByVal frm As Form, ByVal strHandler As String, Optional ByVal strInput As String = "") As List(Of String)
+        Return Answering(frm, Sub() CallMember(frm, strHandler, frm, EventArgs.Empty), strInput)
+    End Function
+
+    ' The same for any action of the user's.
+    Public Function Answering(ByVal frm As Form, ByVal actUser As Action, Optional ByVal strInput As String = "") As List(Of String)
         Dim answerer As New DialogAnswerer(frm, strInput)
         Dim thrAnswer As New Thread(AddressOf answerer.Run)
         thrAnswer.IsBackground = True
         thrAnswer.Start()
-        CallMember(frm, strHandler, frm, EventArgs.Empty)
+        actUser()
         answerer.blnDone = True
         thrAnswer.Join()
         Return answerer.lstMessages

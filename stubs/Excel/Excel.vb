@@ -10,7 +10,16 @@ Imports NPOI.SS.UserModel
 Public Class Application
 
     Public DisplayAlerts As Boolean = True
-    Public ReadOnly Workbooks As New Workbooks
+    Private books As New Workbooks
+    Private blnQuit As Boolean = False
+
+    ' After Quit, Excel is gone: a call through the object fails, as it does with Excel.
+    Public ReadOnly Property Workbooks() As Workbooks
+        Get
+            If blnQuit Then Throw New COMException("The remote server machine does not exist or is unavailable")
+            Return books
+        End Get
+    End Property
 
     ' The sheets of the active workbook, the one opened last.
     Public ReadOnly Property Worksheets(ByVal objIndex As Object) As Worksheet
@@ -25,8 +34,8 @@ Public Class Application
         Next
     End Sub
 
-    ' Nothing to end: the object stays usable, as the reports use it after Quit.
     Public Sub Quit()
+        blnQuit = True
     End Sub
 
 End Class
