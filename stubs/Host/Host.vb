@@ -1,8 +1,9 @@
 ' Stand-in for the part of Windows that Mono lacks: Mono never raises SerialPort.DataReceived.
 ' Windows raises it on a pool thread whenever bytes wait at an open port; here a background loop
-' does that for the serial ports of every open form. Main then starts Marigold through the
-' program's own entry point, from this folder, which holds Marigold and its other stand-ins.
-' It also gives tab pages the Enter event of Windows (see FixEnter).
+' does that for the serial ports of every form it has seen open. Main then starts Marigold
+' through the program's own entry point, from this folder, which holds Marigold and its other
+' stand-ins.
+' It also gives tab pages the Enter event of Windows (see FixEnter), and forms their one Load.
 Imports System.ComponentModel
 Imports System.IO.Ports
 Imports System.Reflection
@@ -32,7 +33,12 @@ Public Module Host
                     If Not lstSeen.Contains(frm) Then
                         lstSeen.Add(frm)
                         frm.BeginInvoke(New Action(Of Control)(AddressOf FixEnter), frm)
+                        frm.BeginInvoke(New Action(Of Form)(AddressOf LoadOnce), frm)
                     End If
+                Next
+                ' Every form seen, since Mono leaves a form out of OpenForms once it is hidden or
+                ' its ShowInTaskbar changes; its ports still raise the event on Windows.
+                For Each frm As Form In lstSeen.ToArray()
                     For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
                         If fi.FieldType Is GetType(SerialPort) Then
                             Dim sp As SerialPort = fi.GetValue(frm)
@@ -62,6 +68,15 @@ Public Module Host
         Dim page As New PageFocus(ehEnter)
         AddHandler ctl.Enter, AddressOf page.OnEnter
         AddHandler ctl.Leave, AddressOf page.OnLeave
+    End Sub
+
+    ' Mono raises a form's Load again when its window is made anew, as Hide and Restore do by
+    ' changing ShowInTaskbar; Windows raises it once. A form is seen here after its Load, so its
+    ' Load handlers are taken off.
+    Private Sub LoadOnce(ByVal frm As Form)
+        Dim objKey As Object = GetType(Form).GetField("LoadEvent", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim ehl As EventHandlerList = GetType(Component).GetProperty("Events", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm, Nothing)
+        ehl.RemoveHandler(objKey, ehl(objKey))
     End Sub
 
     Private Class PageFocus
