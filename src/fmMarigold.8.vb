@@ -51,8 +51,8 @@ Partial Public Class fmMarigold
     ' tmrClear empties the Measurement tab 3 s after a BMI reading.
     Private Sub TimeOut(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
 
-        ' The timer runs on a pool thread; the labels are cleared on the form's thread.
-        If Me.InvokeRequired Then
+        ' The timer runs on a pool thread; an open form's labels are cleared on the form's thread.
+        If Me.InvokeRequired And Me.IsHandleCreated Then
             Me.Invoke(New System.Timers.ElapsedEventHandler(AddressOf TimeOut), sender, e)
             Return
         End If
