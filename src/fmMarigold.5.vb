@@ -90,7 +90,8 @@ Partial Public Class fmMarigold
 
                         'Age, one less until this year's birthday
                         Dim dtBirth As Date = CDate(fIndividual.Worksheets("Personal Particulars").Cells(lRow, 4).value)
-                        fTemplate.Worksheets("Report").Cells(4, 2) = Now.Year - dtBirth.Year - IIf(dtBirth.AddYears(Now.Year - dtBirth.Year) > Today, 1, 0)
+                        Dim intAge As Integer = Now.Year - dtBirth.Year - IIf(dtBirth.AddYears(Now.Year - dtBirth.Year) > Today, 1, 0)
+                        fTemplate.Worksheets("Report").Cells(4, 2) = intAge
 
                         ' The same details are repeated at rows 60 to 63 for the second part of
                         ' the report.
@@ -101,7 +102,7 @@ Partial Public Class fmMarigold
                         fTemplate.Worksheets("Report").Cells(62, 2) = sAns
 
                         'Age
-                        fTemplate.Worksheets("Report").Cells(63, 2) = Now.Year - dtBirth.Year - IIf(dtBirth.AddYears(Now.Year - dtBirth.Year) > Today, 1, 0)
+                        fTemplate.Worksheets("Report").Cells(63, 2) = intAge
 
                         Exit For
                     End If
