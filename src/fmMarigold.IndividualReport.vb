@@ -110,41 +110,41 @@ Partial Public Class fmMarigold
 
                 ' Starting values assume every reading lies between 0 and 1000. With no matching
                 ' rows, 0 and 1000 are reported.
-                Dim sngMaxWeight As Single = 0
                 Dim sngMaxHeight As Single = 0
+                Dim sngMaxWeight As Single = 0
                 Dim sngMaxBMI As Single = 0
-                Dim sngMinWeight As Single = 1000
                 Dim sngMinHeight As Single = 1000
+                Dim sngMinWeight As Single = 1000
                 Dim sngMinBMI As Single = 1000
 
                 For lRow = 1 To lDestinationRow
-                    If sngMinWeight > fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value Then sngMinWeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value)
-                    If fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value > sngMaxWeight Then sngMaxWeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value)
-                    If sngMinHeight > fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value Then sngMinHeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value)
-                    If fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value > sngMaxHeight Then sngMaxHeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value)
+                    If sngMinHeight > fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value Then sngMinHeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value)
+                    If fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value > sngMaxHeight Then sngMaxHeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 2).value)
+                    If sngMinWeight > fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value Then sngMinWeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value)
+                    If fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value > sngMaxWeight Then sngMaxWeight = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 3).value)
                     If sngMinBMI > fTemplate.Worksheets("Data").Cells(lRow + 1, 4).value Then sngMinBMI = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 4).value)
                     If fTemplate.Worksheets("Data").Cells(lRow + 1, 4).value > sngMaxBMI Then sngMaxBMI = CSng(fTemplate.Worksheets("Data").Cells(lRow + 1, 4).value)
                 Next
 
-                ' Column 2 is shown with an "m" suffix and column 3 with "kg", matching how w and
-                ' h are used below.
-                fTemplate.Worksheets("Report").Cells(6, 2) = (sngMaxWeight).ToString("0.00m")
-                fTemplate.Worksheets("Report").Cells(6, 4) = (sngMinWeight).ToString("0.00m")
-                fTemplate.Worksheets("Report").Cells(7, 2) = (sngMaxHeight).ToString("0.0kg")
-                fTemplate.Worksheets("Report").Cells(7, 4) = (sngMinHeight).ToString("0.0kg")
-                fTemplate.Worksheets("Report").Cells(8, 2) = (sngMaxBMI).ToString("0.00")
-                fTemplate.Worksheets("Report").Cells(8, 4) = (sngMinBMI).ToString("0.00")
+                ' Column 2 is the height, shown with an "m" suffix, and column 3 the weight, with
+                ' "kg".
+                fTemplate.Worksheets("Report").Cells(6, 2) = sngMaxHeight.ToString("0.00m")
+                fTemplate.Worksheets("Report").Cells(6, 4) = sngMinHeight.ToString("0.00m")
+                fTemplate.Worksheets("Report").Cells(7, 2) = sngMaxWeight.ToString("0.0kg")
+                fTemplate.Worksheets("Report").Cells(7, 4) = sngMinWeight.ToString("0.0kg")
+                fTemplate.Worksheets("Report").Cells(8, 2) = sngMaxBMI.ToString("0.00")
+                fTemplate.Worksheets("Report").Cells(8, 4) = sngMinBMI.ToString("0.00")
 
                 ' The latest figures come from the last copied row, which is the last match in
                 ' master row order. With no matching rows this reads row 1 of Data; a value there
                 ' that is not a number throws, and the Catch ends the run with its message.
-                Dim w As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 2).value)
-                Dim h As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 3).value)
+                Dim h As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 2).value)
+                Dim w As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 3).value)
                 Dim bmi As Single = CSng(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 4).value)
 
-                fTemplate.Worksheets("Report").Cells(10, 2) = (w).ToString("0.00m")
-                fTemplate.Worksheets("Report").Cells(11, 2) = (h).ToString("0.0kg")
-                fTemplate.Worksheets("Report").Cells(12, 2) = (bmi).ToString("0.00")
+                fTemplate.Worksheets("Report").Cells(10, 2) = h.ToString("0.00m")
+                fTemplate.Worksheets("Report").Cells(11, 2) = w.ToString("0.0kg")
+                fTemplate.Worksheets("Report").Cells(12, 2) = bmi.ToString("0.00")
                 ' Column 4 shows the first copied row next to the latest one in column 2.
                 fTemplate.Worksheets("Report").Cells(10, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 2).value, 2).ToString & "m"
                 fTemplate.Worksheets("Report").Cells(11, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 3).value, 1).ToString & "kg"
@@ -167,18 +167,18 @@ Partial Public Class fmMarigold
                 ' empty.
                 Select Case bmi
                     Case Is >= 23
-                        ' Amount to reach the nearest healthy bound, using column 2 as w and
-                        ' column 3 as h. Example: w 1.70, h 75.0 gives 23 × 2.89 − 75 = −8.5kg.
-                        fTemplate.Worksheets("Report").Cells(16, 2) = Format((23 * w * w) - h, "0.0") & "kg"
+                        ' Amount to reach the nearest healthy bound. Example: h 1.70, w 75.0
+                        ' gives 23 × 2.89 − 75 = −8.5kg.
+                        fTemplate.Worksheets("Report").Cells(16, 2) = Format((23 * h * h) - w, "0.0") & "kg"
                     Case Is < 18.5
-                        fTemplate.Worksheets("Report").Cells(16, 2) = Format((18.5 * w * w) - h, "0.0") & "kg"
+                        fTemplate.Worksheets("Report").Cells(16, 2) = Format((18.5 * h * h) - w, "0.0") & "kg"
                     Case Else
                         fTemplate.Worksheets("Report").Cells(16, 2) = ""
                 End Select
 
-                ' Healthy range from BMI 18.5 to 23 at value w. Example: w 1.70 gives "53.5kg -
+                ' Healthy range from BMI 18.5 to 23 at height h. Example: h 1.70 gives "53.5kg -
                 ' 66.5kg".
-                fTemplate.Worksheets("Report").Cells(15, 2) = Format(18.5 * w * w, "0.0") & "kg - " & Format(23 * w * w, "0.0") & "kg"
+                fTemplate.Worksheets("Report").Cells(15, 2) = Format(18.5 * h * h, "0.0") & "kg - " & Format(23 * h * h, "0.0") & "kg"
                 ' Change from the first to the last copied row. Example: 70.0 then 72.5 gives
                 ' "2.5kg".
                 fTemplate.Worksheets("Report").Cells(17, 2) = Format(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 3).value - fTemplate.Worksheets("Data").Cells(2, 3).value, "0.0") & "kg"
@@ -204,11 +204,11 @@ Partial Public Class fmMarigold
 
                 Dim lLastSBP As Integer = CInt(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 8).value)
                 Dim lLastDBP As Integer = CInt(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 9).value)
-                Dim lLastValue As Integer = CInt(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 10).value)
+                Dim lLastPulse As Integer = CInt(fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 10).value)
 
                 fTemplate.Worksheets("Report").Cells(68, 2) = lLastSBP
                 fTemplate.Worksheets("Report").Cells(69, 2) = lLastDBP
-                fTemplate.Worksheets("Report").Cells(70, 2) = lLastValue
+                fTemplate.Worksheets("Report").Cells(70, 2) = lLastPulse
                 fTemplate.Worksheets("Report").Cells(68, 4) = fTemplate.Worksheets("Data").Cells(2, 8).value
                 fTemplate.Worksheets("Report").Cells(69, 4) = fTemplate.Worksheets("Data").Cells(2, 9).value
                 fTemplate.Worksheets("Report").Cells(72, 2) = fTemplate.Worksheets("Data").Cells(lDestinationRow + 1, 11).value
