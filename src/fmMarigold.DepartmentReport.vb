@@ -42,12 +42,12 @@ Partial Public Class fmMarigold
             Dim sngHtMin As Single
             Dim sngWtMin As Single
             Dim sngBmiMin As Single
-            Dim sngBpSMin As Single
+            Dim sngWtChangeMin As Single
 
             Dim sngHtMax As Single
             Dim sngWtMax As Single
             Dim sngBmiMax As Single
-            Dim sngBpSMax As Single
+            Dim sngWtChangeMax As Single
 
             Dim sngAvHt As Single
             Dim sngAvWt As Single
@@ -55,10 +55,10 @@ Partial Public Class fmMarigold
 
             Dim iEntryCount As Integer
 
-            Dim Personal() As Personal
+            Dim tblPersonal() As Personal
             Dim iSize As Integer
 
-            Dim Measurement() As Measurement = {}
+            Dim tblMeasurement() As Measurement = {}
             Dim iMSize As Integer
 
             Dim mea As Measurement
@@ -112,9 +112,9 @@ Partial Public Class fmMarigold
 
                 If UCase(per.DeptName) = sDept Then
                     ' iMatch is both the next free index and the number of matches so far.
-                    ReDim Preserve Personal(iMatch)
+                    ReDim Preserve tblPersonal(iMatch)
 
-                    Personal(iMatch) = per
+                    tblPersonal(iMatch) = per
 
                     iMatch = iMatch + 1
                 End If
@@ -130,10 +130,10 @@ Partial Public Class fmMarigold
                 mea = New Measurement
                 mea.IDNum = objEx.Worksheets("All").Cells(iPerson + 2, 1).value
 
-                ' A measurement row is added once for each Personal entry with the same ID, so an
+                ' A measurement row is added once for each tblPersonal entry with the same ID, so an
                 ' ID listed twice in the department duplicates its rows.
                 For iEntryCount = 0 To iSize - 1
-                    If mea.IDNum = Personal(iEntryCount).IDNum Then
+                    If mea.IDNum = tblPersonal(iEntryCount).IDNum Then
 
                         mea.UserHt = objEx.Worksheets("All").Cells(iPerson + 2, 2).value
                         mea.UserWt = objEx.Worksheets("All").Cells(iPerson + 2, 3).value
@@ -147,11 +147,11 @@ Partial Public Class fmMarigold
                         mea.UserDia = objEx.Worksheets("All").Cells(iPerson + 2, 9).value
                         mea.UserBPCat = objEx.Worksheets("All").Cells(iPerson + 2, 11).value
 
-                        ' Measurement keeps the All sheet's row order. Below, the first row for an
-                        ' ID counts as the first entry and the last row as the latest. Dates are
+                        ' tblMeasurement keeps the All sheet's row order. Below, the first row for
+                        ' an ID counts as the first entry and the last row as the latest. Dates are
                         ' never compared, so the sheet must already be in date order.
-                        ReDim Preserve Measurement(iMSize)
-                        Measurement(iMSize) = mea
+                        ReDim Preserve tblMeasurement(iMSize)
+                        tblMeasurement(iMSize) = mea
                         iMSize = iMSize + 1
                     End If
                 Next
@@ -178,13 +178,13 @@ Partial Public Class fmMarigold
             iUserCount = 0
 
             'Filter the highest entry date for each person
-            For iPerson = 0 To Measurement.Count - 1
+            For iPerson = 0 To tblMeasurement.Count - 1
                 'Scan to check entry date
                 bTemp = False
                 ' Only the first occurrence of an ID writes a row, so iUserCount counts distinct
                 ' people and later rows of the same ID are skipped here.
                 For iEntryCount = 0 To iPerson - 1
-                    If Measurement(iEntryCount).IDNum = Measurement(iPerson).IDNum Then
+                    If tblMeasurement(iEntryCount).IDNum = tblMeasurement(iPerson).IDNum Then
                         bTemp = True
                         Exit For
                     End If
@@ -195,7 +195,7 @@ Partial Public Class fmMarigold
                     bTemp = False
                     'Check if He/She is in this particular department
                     For iOwnership = 0 To iRowCount - 1
-                        If Personal(iOwnership).IDNum = Measurement(iPerson).IDNum Then
+                        If tblPersonal(iOwnership).IDNum = tblMeasurement(iPerson).IDNum Then
                             bTemp = True
                             Exit For
                         End If
@@ -204,43 +204,43 @@ Partial Public Class fmMarigold
                     ' After Exit For, iOwnership still points at the matching person.
                     If bTemp = True Then 'Check if He/She is in this particular department
                         'If Yes, retrieve name
-                        objEx.Worksheets("Full Records").Cells(iUserCount + 1, 1) = Personal(iOwnership).PersonalName
+                        objEx.Worksheets("Full Records").Cells(iUserCount + 1, 1) = tblPersonal(iOwnership).PersonalName
                     Else
                         'If No retrieve ID
-                        objEx.Worksheets("Full Records").Cells(iUserCount + 1, 1) = Measurement(iPerson).IDNum
+                        objEx.Worksheets("Full Records").Cells(iUserCount + 1, 1) = tblMeasurement(iPerson).IDNum
                     End If
 
                     ' Data starts at row 2, under the header. Columns 2 to 5 hold the first entry.
-                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 2) = Measurement(iPerson).MeasurementDate
-                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 3) = Measurement(iPerson).UserHt
-                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 4) = Measurement(iPerson).UserWt
-                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 5) = Measurement(iPerson).UserBMI
+                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 2) = tblMeasurement(iPerson).MeasurementDate
+                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 3) = tblMeasurement(iPerson).UserHt
+                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 4) = tblMeasurement(iPerson).UserWt
+                    objEx.Worksheets("Full Records").Cells(iUserCount + 1, 5) = tblMeasurement(iPerson).UserBMI
 
 
-                    For iEntryCount = 0 To Measurement.Count - 1
+                    For iEntryCount = 0 To tblMeasurement.Count - 1
                         ' This walks from the end, so the first hit is the latest row for this ID.
                         ' With Count = 5, iEntryCount 0 checks index 4. It always finds at least
                         ' iPerson itself, so a person with a single entry gets the same first and
                         ' latest values.
-                        If Measurement(Measurement.Count - 1 - iEntryCount).IDNum = Measurement(iPerson).IDNum Then
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 6) = Measurement(Measurement.Count - 1 - iEntryCount).MeasurementDate
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 7) = Measurement(Measurement.Count - 1 - iEntryCount).UserHt
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 8) = Measurement(Measurement.Count - 1 - iEntryCount).UserWt
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 9) = Measurement(Measurement.Count - 1 - iEntryCount).UserBMI
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 10) = Measurement(Measurement.Count - 1 - iEntryCount).UserStatus
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 11) = Measurement(Measurement.Count - 1 - iEntryCount).UserRange
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 14) = Measurement(Measurement.Count - 1 - iEntryCount).UserSys
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 15) = Measurement(Measurement.Count - 1 - iEntryCount).UserDia
-                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 16) = Measurement(Measurement.Count - 1 - iEntryCount).UserBPCat
+                        If tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).IDNum = tblMeasurement(iPerson).IDNum Then
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 6) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).MeasurementDate
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 7) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserHt
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 8) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserWt
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 9) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserBMI
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 10) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserStatus
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 11) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserRange
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 14) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserSys
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 15) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserDia
+                            objEx.Worksheets("Full Records").Cells(iUserCount + 1, 16) = tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserBPCat
                             ' The target is written only when it parses as a number. Any other
                             ' text leaves column 12 empty.
-                            If Single.TryParse(Measurement(Measurement.Count - 1 - iEntryCount).UserTarget, sngTarget) = True Then
+                            If Single.TryParse(tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserTarget, sngTarget) = True Then
                                 objEx.Worksheets("Full Records").Cells(iUserCount + 1, 12) = Format(sngTarget, "0.0")
                             End If
                             ' This is the weight change, latest minus first. 72.5 and 70.0 give
                             ' "2.5". The cell stays blank when there is no change.
-                            If (Measurement(Measurement.Count - 1 - iEntryCount).UserWt - Measurement(iPerson).UserWt) <> 0 Then
-                                objEx.Worksheets("Full Records").Cells(iUserCount + 1, 13) = Format(Measurement(Measurement.Count - 1 - iEntryCount).UserWt - Measurement(iPerson).UserWt, "0.0")
+                            If (tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserWt - tblMeasurement(iPerson).UserWt) <> 0 Then
+                                objEx.Worksheets("Full Records").Cells(iUserCount + 1, 13) = Format(tblMeasurement(tblMeasurement.Count - 1 - iEntryCount).UserWt - tblMeasurement(iPerson).UserWt, "0.0")
                             End If
                             Exit For
                         End If
@@ -259,8 +259,8 @@ Partial Public Class fmMarigold
             sngWtMin = 1000
             sngBmiMax = 0
             sngBmiMin = 1000
-            sngBpSMax = 0
-            sngBpSMin = 1000
+            sngWtChangeMax = 0
+            sngWtChangeMin = 1000
             sngAvHt = 0
             sngAvWt = 0
             sngAvBmi = 0
@@ -299,12 +299,12 @@ Partial Public Class fmMarigold
                     sngBmiMax = objEx.Worksheets("Full Records").Cells(iPerson + 1, 9).value
                 End If
 
-                If sngBpSMin > objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value Then
-                    sngBpSMin = objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value
+                If sngWtChangeMin > objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value Then
+                    sngWtChangeMin = objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value
                 End If
 
-                If objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value > sngBpSMax Then
-                    sngBpSMax = objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value
+                If objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value > sngWtChangeMax Then
+                    sngWtChangeMax = objEx.Worksheets("Full Records").Cells(iPerson + 1, 13).value
                 End If
 
 
@@ -322,8 +322,8 @@ Partial Public Class fmMarigold
             objEx.Worksheets("Report").Cells(8, 2) = sngBmiMax.ToString("0.00")
             objEx.Worksheets("Report").Cells(8, 4) = sngBmiMin.ToString("0.00")
             objEx.Worksheets("Report").Cells(8, 6) = Format(sngAvBmi / iUserCount, "0.00")
-            objEx.Worksheets("Report").Cells(10, 2) = sngBpSMax.ToString("0.0kg")
-            objEx.Worksheets("Report").Cells(11, 2) = sngBpSMin.ToString("0.0kg")
+            objEx.Worksheets("Report").Cells(10, 2) = sngWtChangeMax.ToString("0.0kg")
+            objEx.Worksheets("Report").Cells(11, 2) = sngWtChangeMin.ToString("0.0kg")
 
 
             ' Formulas in the template are recalculated before the save, so the stored results
