@@ -28,8 +28,8 @@ Partial Public Class fmMarigold
             Dim fTotalBMI As Single
             Dim fMaxBMI As Single
             Dim fMinBMI As Single
-            Dim fTotalUserBestLargest As Single
-            Dim fTotalUserBestSmallest As Single
+            Dim fMaxWtChange As Single
+            Dim fMinWtChange As Single
             Dim bFound As Boolean
             Dim fFigure As Single
             Dim objExcel As Object
@@ -213,8 +213,8 @@ Partial Public Class fmMarigold
             fMinWt = 1000               'Smallest weight so far
             fMaxBMI = 0                 'Largest BMI so far
             fMinBMI = 1000              'Smallest BMI so far
-            fTotalUserBestLargest = 0           'Largest weight difference so far
-            fTotalUserBestSmallest = 1000       'Smallest weight difference so far
+            fMaxWtChange = 0            'Largest weight difference so far
+            fMinWtChange = 1000         'Smallest weight difference so far
             fTotalHt = 0                'Total Height
             fTotalWt = 0                'Total Weight
             fTotalBMI = 0               'Total BMI
@@ -235,8 +235,8 @@ Partial Public Class fmMarigold
                 If objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 9).value > fMaxBMI Then fMaxBMI = objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 9).value
 
                 'Get the difference of the weights
-                If fTotalUserBestSmallest > objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value Then fTotalUserBestSmallest = objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value
-                If objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value > fTotalUserBestLargest Then fTotalUserBestLargest = objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value
+                If fMinWtChange > objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value Then fMinWtChange = objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value
+                If objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value > fMaxWtChange Then fMaxWtChange = objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 13).value
             Next
 
 
@@ -254,8 +254,8 @@ Partial Public Class fmMarigold
             objExcel.Worksheets("Report").Cells(8, 4).Value = fMinBMI.ToString("0.00")
             objExcel.Worksheets("Report").Cells(8, 6).Value = Format(fTotalBMI / iUniqueRecords, "0.00")
 
-            objExcel.Worksheets("Report").Cells(10, 2).Value = fTotalUserBestLargest.ToString("0.00kg")
-            objExcel.Worksheets("Report").Cells(11, 2).Value = fTotalUserBestSmallest.ToString("0.00kg")
+            objExcel.Worksheets("Report").Cells(10, 2).Value = fMaxWtChange.ToString("0.00kg")
+            objExcel.Worksheets("Report").Cells(11, 2).Value = fMinWtChange.ToString("0.00kg")
 
             'Trigger the full report to be re-calculated
             objExcel.CalculateFull()   'Re-calculate the records database
