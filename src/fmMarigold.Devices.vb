@@ -246,7 +246,7 @@ Partial Public Class fmMarigold
 
     Private Sub spBMI_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles spBMI.DataReceived
 
-        Dim strID, strCurrStat, strcRNGE As String
+        Dim strID, strCurrStat, strCurrRange As String
         Dim sngHt, sngWt, sngBMI, sngHWt, sngLWt, sngTarget As Single
 
         ' A reading updates the labels, so it is handled on the form's thread.
@@ -276,16 +276,16 @@ Partial Public Class fmMarigold
                 If strRecord.StartsWith(Chr(2)) And strRecord.EndsWith(Chr(3)) Then
                     strID = String.Empty
                     strCurrStat = String.Empty
-                    strcRNGE = String.Empty
-                    Call GetInfo(strRecord, strID, sngHt, sngWt, sngBMI, sngLWt, sngHWt, strCurrStat, strcRNGE, sngTarget)
-                    Call UpdateExcel(strID, sngHt, sngWt, sngBMI, strCurrStat, sngTarget, strcRNGE, intS, intD, CInt(strPulse), strBPCat)
+                    strCurrRange = String.Empty
+                    Call GetInfo(strRecord, strID, sngHt, sngWt, sngBMI, sngLWt, sngHWt, strCurrStat, strCurrRange, sngTarget)
+                    Call UpdateExcel(strID, sngHt, sngWt, sngBMI, strCurrStat, sngTarget, strCurrRange, intS, intD, CInt(strPulse), strBPCat)
 
                     lbID.Text = strID
                     lbWt.Text = sngWt.ToString & " kg"
                     lbHt.Text = sngHt.ToString & " m"
                     lbBMI.Text = sngBMI.ToString & " kg/m²"
                     lbTarget.Text = sngTarget.ToString & " kg"
-                    lbRange.Text = strcRNGE
+                    lbRange.Text = strCurrRange
                     lbStatus.Text = strCurrStat
                     strRecord = String.Empty
                     spPRT.WriteLine(strPrint(strID, sngHt, sngWt, intS, intD, strPulse, strBPCat))
