@@ -319,7 +319,7 @@ Partial Public Class fmMarigold
             ' calculate weight range
             LowWt = FormatNumber((18.5 * sngHt * sngHt), 1)
             HighWt = FormatNumber((23 * sngHt * sngHt), 1)
-            strRange = FormatNumber(LowWt, 1).ToString & " kg - " & FormatNumber(HighWt, 1).ToString & " kg"
+            strRange = FormatNumber(LowWt, 1) & " kg - " & FormatNumber(HighWt, 1) & " kg"
 
             ' check BMI and assign status to strStatus
             Select Case sngBMI
@@ -415,10 +415,9 @@ Partial Public Class fmMarigold
           ByVal sngTarget As Single, ByVal strrange As String, ByVal intSys As Integer, ByVal intDia As Integer, ByVal intPulse As Integer, ByVal strCat As String)
 
         Try
-            Dim Y, X As Integer
+            Dim X As Integer
             objXls.workbooks.open(My.Application.Info.DirectoryPath & "\Full.xls")
-            Y = objXls.worksheets(1).usedrange.rows.count
-            X = Y + 1
+            X = objXls.worksheets(1).usedrange.rows.count + 1
 
             objXls.worksheets(1).cells(X, 1) = strID
             objXls.worksheets(1).cells(X, 2) = sngHt
@@ -437,10 +436,10 @@ Partial Public Class fmMarigold
             objXls.worksheets(1).cells(X, 13) = TimeOfDay
 
             objXls.DisplayAlerts = False
-            For Each xls As Object In CType(objXls, Object).Workbooks
+            For Each xls As Object In objXls.Workbooks
                 xls.Save()
             Next
-            CType(objXls, Object).Workbooks.Close()
+            objXls.Workbooks.Close()
         Catch ex As Exception
             MsgBox("Measurement not saved to Full.xls: " & ex.Message, MsgBoxStyle.Critical, "Full.xls")
             If objXls IsNot Nothing Then objXls.Workbooks.Close()

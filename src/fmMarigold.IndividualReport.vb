@@ -146,9 +146,9 @@ Partial Public Class fmMarigold
                 fTemplate.Worksheets("Report").Cells(11, 2) = w.ToString("0.0kg")
                 fTemplate.Worksheets("Report").Cells(12, 2) = bmi.ToString("0.00")
                 ' Column 4 shows the first copied row next to the latest one in column 2.
-                fTemplate.Worksheets("Report").Cells(10, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 2).value, 2).ToString & "m"
-                fTemplate.Worksheets("Report").Cells(11, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 3).value, 1).ToString & "kg"
-                fTemplate.Worksheets("Report").Cells(12, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 4).value, 2).ToString
+                fTemplate.Worksheets("Report").Cells(10, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 2).value, 2) & "m"
+                fTemplate.Worksheets("Report").Cells(11, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 3).value, 1) & "kg"
+                fTemplate.Worksheets("Report").Cells(12, 4) = FormatNumber(fTemplate.Worksheets("Data").Cells(2, 4).value, 2)
 
                 ' Category bounds are 18.5, 23 and 27.5. Each Case takes the first bound the value
                 ' falls under.
