@@ -7,15 +7,15 @@ Partial Public Class fmMarigold
 
         Try
 
-            'STEP 1: Show the notify icon
-            'STEP 2: Create a context menu with the options to exit and restore
-            '          the app (the actual menu options created in the main form, not the 
-            '          design surface).
+            'Show the notify icon
+            'Create a context menu with the options to exit and restore
+            'the app (the actual menu options created in the main form, not the 
+            'design surface).
 
-                'STEP 3: Create the in-form menu items
+                'Create the in-form menu items
                 ' menuItem1 (exit the app) and menuItem2 (restore the app)
 
-                'STEP 3.1: Add 2 menu items to the context menu
+                'Add 2 menu items to the context menu
                 icoMarigold.Visible = True
                 mnu = New ContextMenu()
                 ' Assigning new items to the WithEvents fields moves the Handles wiring onto them,
@@ -25,7 +25,7 @@ Partial Public Class fmMarigold
                 mnu.MenuItems.AddRange(New MenuItem() {menuItem1})
                 mnu.MenuItems.AddRange(New MenuItem() {menuItem2})
     
-                ' STEP 3.2: Set the text of the menu items and the index
+                'Set the text of the menu items and the index
                 menuItem1.Index = 0
                 menuItem1.Text = "Exit"
 
@@ -34,7 +34,7 @@ Partial Public Class fmMarigold
                 menuItem2.Index = 0
                 menuItem2.Text = "Restore"
 
-                'STEP 3.3: Set the context menu for this icon
+                'Set the context menu for this icon
                 icoMarigold.ContextMenu = mnu
 
 
