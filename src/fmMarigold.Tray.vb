@@ -13,26 +13,26 @@ Partial Public Class fmMarigold
             'design surface).
 
                 'Create the in-form menu items
-                ' menuItem1 (exit the app) and menuItem2 (restore the app)
+                ' mnuExit (exit the app) and mnuRestore (restore the app)
 
                 'Add 2 menu items to the context menu
                 icoMarigold.Visible = True
                 mnu = New ContextMenu()
                 ' Assigning new items to the WithEvents fields moves the Handles wiring onto them,
                 ' so the click handlers below follow each rebuilt menu.
-                menuItem1 = New MenuItem()
-                menuItem2 = New MenuItem()
-                mnu.MenuItems.AddRange(New MenuItem() {menuItem1})
-                mnu.MenuItems.AddRange(New MenuItem() {menuItem2})
+                mnuExit = New MenuItem()
+                mnuRestore = New MenuItem()
+                mnu.MenuItems.AddRange(New MenuItem() {mnuExit})
+                mnu.MenuItems.AddRange(New MenuItem() {mnuRestore})
     
                 'Set the text of the menu items and the index
-                menuItem1.Index = 0
-                menuItem1.Text = "Exit"
+                mnuExit.Index = 0
+                mnuExit.Text = "Exit"
 
                 ' Setting Index reorders the item within the menu; Restore is placed at 0 last, so
                 ' it sits above Exit.
-                menuItem2.Index = 0
-                menuItem2.Text = "Restore"
+                mnuRestore.Index = 0
+                mnuRestore.Text = "Restore"
 
                 'Set the context menu for this icon
                 icoMarigold.ContextMenu = mnu
@@ -49,14 +49,14 @@ Partial Public Class fmMarigold
         
     End Sub
 
-    Private Sub menuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem1.Click
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         ' End stops the process without further cleanup, so the icon is disposed first to take it
         ' out of the tray at once.
         icoMarigold.Dispose()
         End
     End Sub
 
-    Private Sub menuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem2.Click
+    Private Sub mnuRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRestore.Click
         Me.Visible = True
         Me.WindowState = FormWindowState.Normal
         Me.ShowInTaskbar = True

@@ -125,8 +125,8 @@ Partial Public Class fmMarigold
     ''' WithEvents lets Click handlers attach through Handles clauses. Assigning a new MenuItem to
     ''' the field moves those handlers to it.
     ''' </summary>
-    Friend WithEvents menuItem1 As MenuItem                           ' Menu item for the context menu
-    Friend WithEvents menuItem2 As MenuItem                           ' Menu item for the context menu
+    Friend WithEvents mnuExit As MenuItem                             ' Menu item for the context menu
+    Friend WithEvents mnuRestore As MenuItem                          ' Menu item for the context menu
 
     ''' <summary>
     ''' Every control field is Nothing until InitializeComponent runs, so no control may be touched

@@ -26,7 +26,7 @@ Public Class StartTests
         Dim ico As NotifyIcon = GetMember(frm, "icoMarigold")
         CallMember(frm, "bnHide_Click", frm, EventArgs.Empty)
         Assert.Equal({False, True}, {frm.Visible, ico.Visible})
-        CType(GetMember(frm, "menuItem2"), MenuItem).PerformClick()
+        CType(GetMember(frm, "mnuRestore"), MenuItem).PerformClick()
         Assert.Equal({True, False, True}, {frm.Visible, ico.Visible, frm.ShowInTaskbar})
         frm.Close()
     End Sub
