@@ -29,7 +29,7 @@ Public Module Devices
             Dim arrWords() As String = strLine.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             Try
                 If arrWords.Length = 4 AndAlso arrWords(0) = "bp" Then
-                    spBP.Write(CInt(arrWords(1)).ToString("000") & CInt(arrWords(2)).ToString("000") & CInt(arrWords(3)).ToString("000") & Chr(13))
+                    spBP.Write(CInt(arrWords(1)).ToString("000") & CInt(arrWords(2)).ToString("000") & CInt(arrWords(3)).ToString("000") & vbCr)
                     Console.WriteLine("BP sent")
                 ElseIf arrWords.Length = 4 AndAlso arrWords(0) = "bmi" Then
                     Dim dblWt As Double = Double.Parse(arrWords(2), CultureInfo.InvariantCulture)
@@ -65,9 +65,9 @@ Public Module Devices
             Try
                 For Each strLine As String In Lines(spPRT, strPRT)
                     If strLine = Chr(27) & "@" & Chr(29) & "IB" Then
-                        spPRT.Write("EPSON TM-L90" & Chr(13))
+                        spPRT.Write("EPSON TM-L90" & vbCr)
                     Else
-                        Console.WriteLine("LABEL " & strLine.TrimEnd(Chr(13)))
+                        Console.WriteLine("LABEL " & strLine.TrimEnd(vbCr))
                     End If
                 Next
                 For Each strLine As String In Lines(spBP, strBP)
