@@ -36,8 +36,8 @@ Partial Public Class fmMarigold
             Dim tblDatabase() As Measurement
             Dim tblPersonal() As Personal
             Dim bMatchFound As Boolean
-            Dim itbl As Measurement
-            Dim iTempPerson As Personal
+            Dim mea As Measurement
+            Dim per As Personal
 
             Me.Cursor = Cursors.WaitCursor
 
@@ -85,19 +85,19 @@ Partial Public Class fmMarigold
             For iRowCount = 0 To iTotUserRecords
                 pbReport.Value = iRowCount
                 'Put the data into the database array
-                itbl = New Measurement()
-                itbl.IDNum = objExcel.Worksheets("All").Cells(iRowCount + 2, 1).value()
-                itbl.UserHt = objExcel.Worksheets("All").Cells(iRowCount + 2, 2).value
-                itbl.UserWt = objExcel.Worksheets("All").Cells(iRowCount + 2, 3).value
-                itbl.UserBMI = objExcel.Worksheets("All").Cells(iRowCount + 2, 4).value
-                itbl.UserStatus = objExcel.Worksheets("All").Cells(iRowCount + 2, 5).value
-                itbl.UserRange = objExcel.Worksheets("All").Cells(iRowCount + 2, 6).value
-                itbl.UserTarget = objExcel.Worksheets("All").Cells(iRowCount + 2, 7).value
-                itbl.MeasurementDate = objExcel.Worksheets("All").Cells(iRowCount + 2, 12).value
-                itbl.UserSys = objExcel.Worksheets("All").Cells(iRowCount + 2, 8).value
-                itbl.UserDia = objExcel.Worksheets("All").Cells(iRowCount + 2, 9).value
-                itbl.UserBPCat = objExcel.Worksheets("All").Cells(iRowCount + 2, 11).value
-                tblDatabase(iRowCount) = itbl
+                mea = New Measurement()
+                mea.IDNum = objExcel.Worksheets("All").Cells(iRowCount + 2, 1).value()
+                mea.UserHt = objExcel.Worksheets("All").Cells(iRowCount + 2, 2).value
+                mea.UserWt = objExcel.Worksheets("All").Cells(iRowCount + 2, 3).value
+                mea.UserBMI = objExcel.Worksheets("All").Cells(iRowCount + 2, 4).value
+                mea.UserStatus = objExcel.Worksheets("All").Cells(iRowCount + 2, 5).value
+                mea.UserRange = objExcel.Worksheets("All").Cells(iRowCount + 2, 6).value
+                mea.UserTarget = objExcel.Worksheets("All").Cells(iRowCount + 2, 7).value
+                mea.MeasurementDate = objExcel.Worksheets("All").Cells(iRowCount + 2, 12).value
+                mea.UserSys = objExcel.Worksheets("All").Cells(iRowCount + 2, 8).value
+                mea.UserDia = objExcel.Worksheets("All").Cells(iRowCount + 2, 9).value
+                mea.UserBPCat = objExcel.Worksheets("All").Cells(iRowCount + 2, 11).value
+                tblDatabase(iRowCount) = mea
             Next
 
             With objExcel.worksheets("Personal Particulars")
@@ -113,12 +113,12 @@ Partial Public Class fmMarigold
             For iRowCount = 0 To iTotPersonalList
                 pbReport.Value = iRowCount
                 'Put the data into the database array
-                iTempPerson = New Personal()
+                per = New Personal()
                 ' This sheet is read from row 1, so index 0 holds sheet row 1. The name lookup
                 ' below starts at index 1 and never consults it.
-                iTempPerson.IDNum = objExcel.Worksheets("Personal Particulars").Cells(iRowCount + 1, 2).value()
-                iTempPerson.PersonalName = objExcel.Worksheets("Personal Particulars").Cells(iRowCount + 1, 3).value()
-                tblPersonal(iRowCount) = iTempPerson
+                per.IDNum = objExcel.Worksheets("Personal Particulars").Cells(iRowCount + 1, 2).value()
+                per.PersonalName = objExcel.Worksheets("Personal Particulars").Cells(iRowCount + 1, 3).value()
+                tblPersonal(iRowCount) = per
             Next
 
             'Close the database 
