@@ -22,9 +22,7 @@ Public Module Station
     End Sub
 
     Public Function CallMember(ByVal obj As Object, ByVal strName As String, ByVal ParamArray args() As Object) As Object
-        Dim mi As MethodInfo = obj.GetType().GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic)
-        Dim objResult As Object = mi.Invoke(obj, args)
-        Return objResult
+        Return obj.GetType().GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(obj, args)
     End Function
 
     ' Makes the pty pair COMn (in the working folder) - devices/COMn.
