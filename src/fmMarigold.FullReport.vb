@@ -134,9 +134,9 @@ Partial Public Class fmMarigold
             iUniqueRecords = 0
             pbReport.Minimum = 0
             pbReport.Maximum = iTotUserRecords
-            ' The first occurrence of an ID in sheet order is written as the latest measurement,
-            ' and the last occurrence as the oldest. This relies on the "All" sheet listing newer
-            ' rows above older ones.
+            ' The first occurrence of an ID in sheet order is written as the first measurement,
+            ' and the last occurrence as the latest. This relies on the "All" sheet listing older
+            ' rows above newer ones, as UpdateExcel appends them.
             For iRowCount = 0 To iTotUserRecords
                 pbReport.Value = iRowCount
                 bMatchFound = False
@@ -170,16 +170,16 @@ Partial Public Class fmMarigold
                     Else
                         objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 1).Value = tblDatabase(iRowCount).IDNum
                     End If
-                    'Add the latest measurement - Could have more than one date stored on the database
+                    'Add the first measurement - Could have more than one date stored on the database
                     objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 2).Value = tblDatabase(iRowCount).MeasurementDate
                     objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 3).Value = tblDatabase(iRowCount).UserHt
                     objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 4).Value = tblDatabase(iRowCount).UserWt
                     objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 5).Value = tblDatabase(iRowCount).UserBMI
-                    'Find the oldest measurement on the current database
+                    'Find the latest measurement on the current database
                     For iPreviousRecord = 0 To iTotUserRecords
                         ' This scans from the last index back to 0, for example 9, 8, ... 0 when
                         ' iTotUserRecords is 9. The first hit is the bottom-most row for the ID.
-                        ' With a single record, that is the same row as the latest one.
+                        ' With a single record, that is the same row as the first one.
                         If tblDatabase(iTotUserRecords - iPreviousRecord).IDNum = tblDatabase(iRowCount).IDNum Then
                             objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 6).Value = tblDatabase(iTotUserRecords - iPreviousRecord).MeasurementDate
                             objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 7).Value = tblDatabase(iTotUserRecords - iPreviousRecord).UserHt
@@ -194,7 +194,7 @@ Partial Public Class fmMarigold
                             If Single.TryParse(tblDatabase(iTotUserRecords - iPreviousRecord).UserTarget, fFigure) Then
                                 objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 12).Value = Format(fFigure, "0.0")
                             End If
-                            'Weight change between the oldest and the latest measurement
+                            'Weight change between the first and the latest measurement
                             If tblDatabase(iTotUserRecords - iPreviousRecord).UserWt - tblDatabase(iRowCount).UserWt <> 0 Then
                                 objExcel.Worksheets("Full Records").Cells(iUniqueRecords + 1, 13).Value = Format(tblDatabase(iTotUserRecords - iPreviousRecord).UserWt - tblDatabase(iRowCount).UserWt, "0.0")
                             End If
@@ -219,8 +219,8 @@ Partial Public Class fmMarigold
             fTotalWt = 0                'Total Weight
             fTotalBMI = 0               'Total BMI
             For iRowCount = 1 To iUniqueRecords
-                ' Totals and ranges use columns 7 to 9, which hold each person's oldest
-                ' measurement, not the latest one in columns 3 to 5.
+                ' Totals and ranges use columns 7 to 9, which hold each person's latest
+                ' measurement, not the first one in columns 3 to 5.
                 fTotalHt = fTotalHt + objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 7).value
                 fTotalWt = fTotalWt + objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 8).value
                 fTotalBMI = fTotalBMI + objExcel.Worksheets("Full Records").Cells(iRowCount + 1, 9).value
